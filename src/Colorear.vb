@@ -599,9 +599,9 @@ Public Class Colorear
         Dim conBdd As New ConexionBD(conexionEmpleada)
         Dim drTabla As DataTableReader = conBdd.ConsultaBD_DataTableReader(sSql)
         While drTabla.Read
-            ' The whole codigo is added, and the painting loops compare these strings with control
-            ' names unchanged.
-            lista_campos.Add(drTabla.Item("codigo"))
+            ' The control name after -formulario- is added, and the painting loops compare these
+            ' strings with control names.
+            lista_campos.Add(Mid(drTabla.Item("codigo"), Len(formulario) + 3))
         End While
         drTabla.Close()
         Return lista_campos

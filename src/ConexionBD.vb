@@ -578,7 +578,7 @@ Public Class ConexionBD
     End Function
 
     Private Function ConcatenaTodosLosCamposUpdateString(tabla As String, campos() As String, valores() As String) As String
-        Dim prefijo As String = "["
+        Dim prefijo As String = "[" & tabla & "]"
         Dim i As Integer
         Dim cadena As String = ""
         Dim ds As New DataSet
@@ -651,9 +651,6 @@ Public Class ConexionBD
 
             v1 = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
                  "Tipo_Incidencia," &
-                 "Tipo_Incidencia_Modificacion," &
-                 "Texto_Incidencia," &
-                 "Detalle_Incidencia," &
                  "Fichero_incidencia," &
                  "Campo_Incidencia," &
                  "Valor_Inicial_Incidencia," &
@@ -681,13 +678,11 @@ Public Class ConexionBD
 
                 v1 = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
                      "Tipo_Incidencia," &
-                     "Tipo_Incidencia_Modificacion," &
-                     "Texto_Incidencia," &
-                     "Detalle_Incidencia," &
                      "Fichero_incidencia," &
                      "Campo_Incidencia," &
-                     "Valor_Inicial_Incidencia," &
-                     "Valor_Final_Incidencia," &
+                     "Tipo_Incidencia_Modificacion,Valor_Inicial_Incidencia,Valor_Final_Incidencia," &
+                     "Texto_Incidencia,Valor_Inicial_Texto,Valor_Final_Texto," &
+                     "Detalle_Incidencia,Valor_Inicial_Detalle,Valor_Final_Detalle," &
                      "Texto_Libre_Incidencia," &
                      "Autor_Incidencia) " &
                      "VALUES (" & "#" & Date.Now.ToShortDateString & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
@@ -831,7 +826,7 @@ Public Class ConexionBD
 
         If UBound(campos) > 0 Then
 
-            While indice < UBound(campos) And encontrado = False
+            While indice <= UBound(campos) And encontrado = False
                 If Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))) = UCase(campo) Then
                     valorencontrado = UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(1))
                     valorencontrado = Trim(valorencontrado)

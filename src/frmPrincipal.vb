@@ -68,10 +68,10 @@ Public Class frmPrincipal
             objConexionBD = New ConexionBD(con)
             crearTablas()
             tam = New Redimensionar(con, disco_num, procesador)
-            ' Colorear receives, as its fourth argument, the assembly name joined by "." to the
-            ' form's full type name.
+            ' Colorear receives, as its fourth argument, the assembly name joined by "-" to the
+            ' form's full type name, so the text before the hyphen is its table prefix.
             objColor = New Colorear(con, disco_num, procesador,
-                                    System.Reflection.Assembly.GetExecutingAssembly().GetName().Name + "." + Me.GetType.ToString)
+                                    System.Reflection.Assembly.GetExecutingAssembly().GetName().Name + "-" + Me.GetType.ToString)
             objColor.ColorearFormulario(Me)
             ' Passes the form's designed size and the primary screen's working area (the screen
             ' without the taskbar) to CambiarTamaño.
