@@ -120,4 +120,27 @@ Public Class PruebasFormulario
         Assert.That(procesador, [Is].EqualTo("CPU1"))
         f.Close()
     End Sub
+
+    <Test>
+    Public Sub ObtenerDiscoProcesador_SinConfiguraciones_InsertarPCGrabaEstaMaquina()
+        Dim archivo As String = Path.Combine(Application.StartupPath, "Configuraciones.mdb")
+        File.Move(archivo, archivo & ".orig")
+        Try
+            Abrir()
+            Dim disco As String = "x", procesador As String = "x"
+            f.ObtenerDisco_Procesador(disco, procesador)
+            Dim limite As Date = Now.AddSeconds(10)
+            While Not File.Exists(archivo) AndAlso Now < limite
+                Threading.Thread.Sleep(100)
+            End While
+            Threading.Thread.Sleep(500)
+            f.ObtenerDisco_Procesador(disco, procesador)
+            Assert.That(disco, [Is].EqualTo(Environment.MachineName))
+            Assert.That(procesador, [Is].Not.Empty)
+            f.Close()
+        Finally
+            File.Delete(archivo)
+            File.Move(archivo & ".orig", archivo)
+        End Try
+    End Sub
 End Class

@@ -6,7 +6,9 @@ Imports Mono.Data.Sqlite
 
 Module Insertar_PC
     Sub Main()
-        Dim archivo As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Configuraciones.mdb")
+        ' The program starts this tool by a Windows path ("<folder>\Insertar_PC.exe"); read "\" as a separator.
+        Dim ubicacion As String = Reflection.Assembly.GetExecutingAssembly().Location.Replace("\"c, Path.DirectorySeparatorChar)
+        Dim archivo As String = Path.Combine(Path.GetDirectoryName(ubicacion), "Configuraciones.mdb")
         Using con As New SqliteConnection("Data Source=" & archivo & ";Version=3")
             con.Open()
             Using cmd As New SqliteCommand("CREATE TABLE IF NOT EXISTS configuraciones (disco_numero text, procesador text); " &
