@@ -129,7 +129,7 @@ Public Class PruebasFormulario
             Abrir()
             Dim disco As String = "x", procesador As String = "x"
             f.ObtenerDisco_Procesador(disco, procesador)
-            Dim limite As Date = Now.AddSeconds(10)
+            Dim limite As Date = Now.AddSeconds(5)
             While Not File.Exists(archivo) AndAlso Now < limite
                 Threading.Thread.Sleep(100)
             End While
