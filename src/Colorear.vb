@@ -1072,9 +1072,9 @@ Public Class Colorear
                 palabraA_Grabar = palabraA_Grabar.Replace("'", """")
             End If
             ' Space-comma pairs collapse to commas before the lookup and the insert, so Cliente
-            ' ,Nombre becomes Cliente,Nombre; the compared literal ends with a space after the
-            ' word.
-            dtreader = consultaBdd.ConsultaBD_DataTableReader("select CampoID from _restriccion_campos where CampoNombre='" & Replace(palabraA_Grabar, " ,", ",", 1, -1) & " '")
+            ' ,Nombre becomes Cliente,Nombre; the lookup compares the same text that the insert
+            ' stores in campo_nombre.
+            dtreader = consultaBdd.ConsultaBD_DataTableReader("select CampoID from _restriccion_campos where campo_nombre='" & Replace(palabraA_Grabar, " ,", ",", 1, -1) & "'")
             ' An insert happens only when the lookup returns no row, and contador advances only on
             ' that path.
             If dtreader.Read = False Then

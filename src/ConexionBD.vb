@@ -239,8 +239,9 @@ Public Class ConexionBD
     ''' Permite realizar cualquier operación de grabación. No incluye ejecución de sentencias que puedan devolver un valor
     ''' </summary>
     ''' <param name="consulta">Ha de ser una consulta SQL</param>
-    ''' <returns>Un entero con los registros afectados por consulta</returns>
-    Public Function GrabacionBD(consulta As String) As Integer
+    ''' <param name="valores">Valores de los parámetros ? de la consulta, en su orden</param>
+    ''' <returns>Un entero con los registros afectados por consulta, o -1 si la sentencia falla</returns>
+    Public Function GrabacionBD(consulta As String, ParamArray valores() As Object) As Integer
 
         GrabacionBD = 0
 
@@ -255,12 +256,17 @@ Public Class ConexionBD
         Dim cmd As New System.Data.OleDb.OleDbCommand
         Try
             cmd = New System.Data.OleDb.OleDbCommand(consulta, _conexion)
+            For Each valor As Object In valores
+                cmd.Parameters.AddWithValue("?", valor)
+            Next
             GrabacionBD = cmd.ExecuteNonQuery()
 
         Catch exOLEDB As OleDb.OleDbException
-
+            GrabacionBD = -1
+            MsgBox("Error al ejecutar esta sentencia: " & consulta & vbCrLf & vbCrLf & "Descripción del error que da el programa: " & exOLEDB.Message, vbInformation, "ATENCION - Error de grabación")
         Catch ex As Exception
-
+            GrabacionBD = -1
+            MsgBox("Error al ejecutar esta sentencia: " & consulta & vbCrLf & vbCrLf & "Descripción del error que da el programa: " & ex.Message, vbInformation, "ATENCION - Error de grabación")
         End Try
 
         If cmd IsNot Nothing Then
@@ -305,7 +311,7 @@ Public Class ConexionBD
                     cadenatotal = cadenatotal + campos1(i) + FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
                 Else
                     If tienda.Length > 0 Then
-                        cadenatotal = cadenatotal + campos1(i) + "¡ó%&"
+                        cadenatotal = cadenatotal + campos1(i) + FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR + "Tienda" + PARENTESIS_CERRADO
                     Else
                         cadenatotal = cadenatotal + campos1(i) + PARENTESIS_CERRADO
                     End If
@@ -320,12 +326,12 @@ Public Class ConexionBD
         If cadenaCampos.Length > 0 Then
             If tienda.Length > 0 Then
                 cadenaCampos = Mid(cadenaCampos, 1, Len(cadenaCampos) - 1)
-                cadenaCampos = cadenaCampos & SEPARADOR_CAMPOS_VALORES & "Tienda='" & tienda & "'"
+                cadenaCampos = cadenaCampos & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR & "'" & tienda & "'" & PARENTESIS_CERRADO
             End If
 
             Dim consulta As String
             consulta = PALABRAS_CLAVE_INS & Tabla & TOKEN_COMA & cadenatotal & PALABRAS_CLAVE_VALUES & cadenaCampos
-            GrabacionBD(consulta)
+            If GrabacionBD(consulta) < 0 Then Exit Sub
 
             ' Grabacion de la sentencia en BD migracion
 
@@ -384,7 +390,7 @@ Public Class ConexionBD
             cadenaCampos = ConcatenaTodosLosCamposUpdate(Tabla, campos1, camposv)
 
             If tienda.Length > 0 Then
-                cadenaCampos = cadenaCampos & " AND TIENDA='" & tienda & "'"
+                condicion = IIf(condicion = "", "", condicion & " AND ") & "TIENDA='" & tienda & "'"
             End If
 
 
@@ -399,7 +405,7 @@ Public Class ConexionBD
             cadenaCampos = ConcatenaTodosLosCamposUpdateString(Tabla, campos1, camposv)
 
             If tienda.Length > 0 Then
-                cadenaCampos = cadenaCampos & " AND [TIENDA]='" & tienda & "'"
+                condicion = IIf(condicion = "", "", condicion & " AND ") & "[TIENDA]='" & tienda & "'"
             End If
 
             If (condicion = "") Then
@@ -440,7 +446,7 @@ Public Class ConexionBD
             GenerarIncidencia(Tabla, condicion, cadenaCampos, DetalleModificacion, CodIncidencia, codEmpleado_autor, textolibreincidencia)
         End If
 
-        GrabacionBD(v1)
+        If GrabacionBD(v1) < 0 Then Exit Sub
 
         ' Grabacion de la sentencia en BD migracion
         If Migracion Then
@@ -459,7 +465,7 @@ Public Class ConexionBD
             v1 = PALABRAS_CLAVE_DEL & Tabla & PALABRAS_CLAVE_WHERE & condicion
         End If
 
-        GrabacionBD(v1)
+        If GrabacionBD(v1) < 0 Then Exit Sub
 
         ' Grabacion de la sentencia en BD migracion
         If Migracion Then
@@ -657,15 +663,15 @@ Public Class ConexionBD
                  "Valor_Final_Incidencia," &
                  "Texto_Libre_Incidencia," &
                  "Autor_Incidencia) " &
-                 "VALUES (" & "#" & Date.Now.ToShortDateString & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
+                 "VALUES (" & "#" & Date.Now.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
                  ",'" & codigoIncidencia & "'" &
                  ",'" & Tabla & "'" &
                  ",'" & Replace(condicion, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE) & "'" &
                  ",''" &
                  ",''" &
-                 ",'" & textolibreincidencia & "'" &
+                 ",?" &
                  "," & codEmpleado_Autor & ")"
-            GrabacionBD(v1)
+            GrabacionBD(v1, textolibreincidencia)
 
         Else
 
@@ -685,16 +691,16 @@ Public Class ConexionBD
                      "Detalle_Incidencia,Valor_Inicial_Detalle,Valor_Final_Detalle," &
                      "Texto_Libre_Incidencia," &
                      "Autor_Incidencia) " &
-                     "VALUES (" & "#" & Date.Now.ToShortDateString & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
+                     "VALUES (" & "#" & Date.Now.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
                      ",'" & codigoIncidencia & "'" &
                      ",'" & Tabla & "'" &
                      ",'" & Replace(condicion, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE) & "'" &
                      ",'" & tipoincidencia & "','" & valorAnteriorTipo & "','" & valorNuevoTipo & "'" &
                      ",'" & textoincidencia & "','" & valorAnteriorTexto & "','" & valorNuevoTexto & "'" &
-                     ",'" & detalleincidencia & "','" & valorAnteriorDetalle & "','" & valorNuevoDetalle & "','" & textolibreincidencia & "'" &
+                     ",'" & detalleincidencia & "','" & valorAnteriorDetalle & "','" & valorNuevoDetalle & "',?" &
                      "," & codEmpleado_Autor & ")"
 
-                GrabacionBD(v1)
+                GrabacionBD(v1, textolibreincidencia)
 
             End If
         End If
@@ -719,6 +725,8 @@ Public Class ConexionBD
         Dim lector As DataTableReader = ConsultaBD_DataTableReader(consulta)
         Dim valorToken As String
 
+        If lector Is Nothing Then Return False
+
         If lector.Read Then
             valorToken = ConsultaValorTokenParaCampoYLinea(cadenaValores, campo1)
 
@@ -733,8 +741,8 @@ Public Class ConexionBD
                 modificado = True
             End If
 
-            If Err IsNot Nothing Then
-                If Trim(CStr(Trim(lector(0)))) = Trim(valorToken) Then
+            If Err.Number <> 0 Then
+                If Trim(UCase(CStr(Trim(lector(0))))) = Trim(valorToken) Then
 
                 Else
                     valorAnterior1 = CStr(Trim(lector(0)))
@@ -758,8 +766,8 @@ Public Class ConexionBD
                     modificado = True
                 End If
 
-                If Err IsNot Nothing Then
-                    If Trim(CStr(Trim(lector(1)))) = Trim(valorToken) Then
+                If Err.Number <> 0 Then
+                    If Trim(UCase(CStr(Trim(lector(1))))) = Trim(valorToken) Then
 
                     Else
                         valorAnterior2 = CStr(Trim(lector(1)))
@@ -787,8 +795,8 @@ Public Class ConexionBD
                     modificado = True
                 End If
 
-                If Err IsNot Nothing Then
-                    If Trim(CStr(Trim(lector(2)))) = Trim(ConsultaValorTokenParaCampoYLinea(cadenaValores, campo3)) Then
+                If Err.Number <> 0 Then
+                    If Trim(UCase(CStr(Trim(lector(2))))) = Trim(ConsultaValorTokenParaCampoYLinea(cadenaValores, campo3)) Then
 
                     Else
                         valorAnterior3 = CStr(Trim(lector(2)))
@@ -827,7 +835,7 @@ Public Class ConexionBD
         If UBound(campos) > 0 Then
 
             While indice <= UBound(campos) And encontrado = False
-                If Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))) = UCase(campo) Then
+                If Regex.Replace(Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))), "^\[.*\]\.", "") = UCase(campo) Then
                     valorencontrado = UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(1))
                     valorencontrado = Trim(valorencontrado)
                     If Left(valorencontrado, 1) = CARACTER_ASTERISCO Then
@@ -843,7 +851,7 @@ Public Class ConexionBD
             End While
 
         Else
-            If Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))) = UCase(campo) Then
+            If Regex.Replace(Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))), "^\[.*\]\.", "") = UCase(campo) Then
                 valorencontrado = UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(1))
                 valorencontrado = Trim(valorencontrado)
                 If Left(valorencontrado, 1) = CARACTER_ASTERISCO Then
@@ -871,10 +879,10 @@ Public Class ConexionBD
         Dim archivo As String
         numArchivo = FreeFile()
         If tienda = TRABAJAR_CON_TIENDA Then
-            archivo = Dir(ruta & ARCHIVO_COMANDOS_MIGRACION_1, vbNormal)
+            archivo = ruta & ARCHIVO_COMANDOS_MIGRACION_1
 
         Else
-            archivo = Dir(ruta & ARCHIVO_COMANDOS_MIGRACION_2, vbNormal)
+            archivo = ruta & ARCHIVO_COMANDOS_MIGRACION_2
         End If
         Dim escritor As New System.IO.StreamWriter(archivo, True)
         escritor.WriteLine(sentencia)

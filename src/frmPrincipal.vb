@@ -29,8 +29,8 @@ Public Class frmPrincipal
     Dim indice_seleccionado As Long = 0
     ''' <summary>
     ''' Date copied from the Tag of the clicked month column; only its month and year decide which
-    ''' column later shows an amount, but the full value is used in the delete condition and in the
-    ''' inserted row.
+    ''' column later shows an amount and which rows the delete condition replaces, but the full
+    ''' value is stored in the inserted row.
     ''' </summary>
     Dim fecha_seleccionada As Date
     ''' <summary>
@@ -53,8 +53,9 @@ Public Class frmPrincipal
     ''' <summary>
     ''' Order matters here: the file name and password are chosen before the connection string is
     ''' built, the connection is opened before ConexionBD wraps it, and crearTablas needs
-    ''' objConexionBD. Any exception inside the Try is discarded, so the form still shows; members
-    ''' assigned after the failing step keep Nothing.
+    ''' objConexionBD. An exception inside the Try is shown when the connection could not be opened,
+    ''' and Load then closes the form; other exceptions are discarded, so the form still shows, and
+    ''' members assigned after the failing step keep Nothing.
     ''' </summary>
     Public Sub New()
         InitializeComponent()
@@ -77,6 +78,7 @@ Public Class frmPrincipal
             ' without the taskbar) to CambiarTamaño.
             tam.CambiarTamaño(Me, Me.Width, Me.Height, Screen.PrimaryScreen.WorkingArea.Width, Screen.PrimaryScreen.WorkingArea.Height, True)
         Catch ex As Exception
+            If objConexionBD Is Nothing Then MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -94,10 +96,14 @@ Public Class frmPrincipal
 
     ''' <summary>
     ''' Paints the grand-total box yellow, then does the first fill of both grids; this uses
-    ''' objConexionBD created in the constructor.
+    ''' objConexionBD created in the constructor, and without it the form closes once Load ends.
     ''' </summary>
     Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         txtTotalGeneral.BackColor = Color.Yellow
+        If objConexionBD Is Nothing Then
+            BeginInvoke(New MethodInvoker(AddressOf Close))
+            Exit Sub
+        End If
 
         CargarGrid()
     End Sub
@@ -819,7 +825,7 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Saving acts as a replace: importes rows matching the selected code and date are deleted,
+    ''' Saving acts as a replace: importes rows of the selected code in the selected month are deleted,
     ''' then one new row is inserted. It relies on indice_seleccionado and fecha_seleccionada from
     ''' the last grid click; an empty amount box does nothing.
     ''' </summary>
@@ -827,13 +833,14 @@ Public Class frmPrincipal
         Dim texto As String
         If txtImporte.Text.Length > 0 Then
             texto = ""
-            ' The date goes into a Jet #...# literal formatted as M/d/yyyy; the backslashes keep
+            ' The month goes into two Jet #...# literals formatted as M/1/yyyy; the backslashes keep
             ' the slashes literal so the culture's date separator is not substituted. Example: 5
-            ' March 2024 becomes #3/5/2024#.
+            ' March 2024 gives Fecha >= #3/1/2024# and Fecha < #4/1/2024#.
             objConexionBD.Delete_BD_Local("Importes", "",
                                           False,
-                                          "Codigo_Indice=" & CStr(indice_seleccionado) & " and Fecha = #" &
-                                          Format(fecha_seleccionada, "M\/d\/yyyy") & "#")
+                                          "Codigo_Indice=" & CStr(indice_seleccionado) & " and Fecha >= #" &
+                                          Format(fecha_seleccionada, "M\/1\/yyyy") & "# and Fecha < #" &
+                                          Format(fecha_seleccionada.AddMonths(1), "M\/1\/yyyy") & "#")
 
             ' Insert_BD_Local receives name=value pairs separated by semicolons: code 3 and amount
             ' 120.5 give "Codigo_Indice=3;", then the date as CStr renders it, then

@@ -7,7 +7,8 @@
 '   path is used as it is. The Server named in the string is never contacted.
 ' The Jet and T-SQL pieces the program sends are turned into SQLite: #M/d/yyyy# literals and quoted
 ' date texts become one stored form (yyyy-MM-dd HH:mm:ss) read back as Date, [names] and [T].col in
-' UPDATE, GETDATE(), and unnamed expression columns take Jet's ExprNNNN names.
+' UPDATE, GETDATE(), and unnamed expression columns take Jet's ExprNNNN names. Positional ?
+' parameters are bound in the order they are added.
 Imports System.Data.Common
 Imports System.Globalization
 Imports System.IO
@@ -117,9 +118,19 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
+    ''' <summary>Values for the positional ? parameters, bound in the order they are added.</summary>
+    Public Class OleDbParameterCollection
+        Inherits List(Of Object)
+
+        Public Sub AddWithValue(nombre As String, valor As Object)
+            Add(valor)
+        End Sub
+    End Class
+
     Public Class OleDbCommand
         Private ReadOnly sql As String
         Private ReadOnly conexion As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New()
         End Sub
@@ -132,6 +143,9 @@ Namespace Global.System.Data.OleDb
         Public Function ExecuteNonQuery() As Integer
             Try
                 Using cmd As SqliteCommand = conexion.Comando(sql)
+                    For Each valor As Object In Parameters
+                        cmd.Parameters.Add(New SqliteParameter With {.Value = valor})
+                    Next
                     Return cmd.ExecuteNonQuery()
                 End Using
             Catch ex As SqliteException

@@ -22,11 +22,14 @@ Public Class PruebasConexionBD
     Public Sub Jet_InsertUpdateConIncidenciaYDelete()
         Dim f As New frmPrincipal()
         Dim c As New ConexionBD(f.con)
+        File.Delete(Path.Combine(Application.StartupPath, "ComandosMigracion1.txt"))
         c.Insert_BD_Local("Indices", "codigo_indice=1;Concepto=Luz;", "", True, "")
         c.Insert_BD_Local("Importes", "Codigo_Indice=1;Fecha=" & CStr(New Date(2024, 3, 5, 10, 30, 0)) & ";Importe=120.5;", "", False, "")
-        c.Update_BD_Local("Indices", "Concepto=Agua;codigo_indice=2;", "", True, "codigo_indice=1 and Concepto = 'Luz'", True, "MOD", "Concepto||")
+        c.Update_BD_Local("Indices", "Concepto=Agua;codigo_indice=2;", "", True, "codigo_indice=1 and Concepto = 'Luz'", True, "MOD", "Concepto||", "O'Brien")
         Assert.That(Valor(c, "select Concepto from Indices where codigo_indice=2"), [Is].EqualTo("Agua"))
         Assert.That(Valor(c, "select Fichero_incidencia from INCIDENCIAS where Tipo_Incidencia='MOD'"), [Is].EqualTo("Indices"))
+        Assert.That(Valor(c, "select Valor_Final_Incidencia from INCIDENCIAS where Tipo_Incidencia='MOD'"), [Is].EqualTo("AGUA"))
+        Assert.That(Valor(c, "select Texto_Libre_Incidencia from INCIDENCIAS where Tipo_Incidencia='MOD'"), [Is].EqualTo("O'Brien"))
         Assert.That(Valor(c, "select Fecha from importes"), [Is].EqualTo(New Date(2024, 3, 5, 10, 30, 0)))
         c.Update_BD_Local("Indices", "Concepto=Gas;", "", False, "codigo_indice=2", True, "SIN", "")
         Assert.That(Valor(c, "select Campo_Incidencia from INCIDENCIAS where Tipo_Incidencia='SIN'"), [Is].EqualTo("codigo_indice=2"))
@@ -41,12 +44,51 @@ Public Class PruebasConexionBD
     End Sub
 
     <Test>
+    Public Sub Jet_SentenciaFallida_AvisaYNoSeAnotaParaMigracion()
+        Dim f As New frmPrincipal()
+        Dim c As New ConexionBD(f.con)
+        Dim filas As Integer
+        Assert.That(PruebasFormulario.Aceptando(Sub() c.Insert_BD_Local("Indices", "codigo_indice=5;", "", True)), [Is].EqualTo(1))
+        Assert.That(PruebasFormulario.Aceptando(Sub() filas = c.GrabacionBD("delete from NoExiste")), [Is].EqualTo(1))
+        Assert.That(filas, [Is].EqualTo(-1))
+        Assert.That(Log(), [Is].Empty)
+        f.con.Close()
+    End Sub
+
+    <Test>
+    Public Sub Jet_Incidencias_SoloCambiosReales_ConFechaDeHoy()
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            Dim f As New frmPrincipal()
+            Dim c As New ConexionBD(f.con)
+            c.Insert_BD_Local("Indices", "codigo_indice=1;Concepto=Luz;", "", False)
+            c.Insert_BD_Local("Importes", "Codigo_Indice=1;Importe=120,5;", "", False)
+            c.Update_BD_Local("Indices", "Concepto=Luz;", "", False, "codigo_indice=1", True, "IGUAL", "Concepto||")
+            c.Update_BD_Local("Importes", "Importe=120,5;", "", False, "Codigo_Indice=1", True, "IGUAL", "Importe||")
+            Assert.That(Valor(c, "select count(*) from INCIDENCIAS"), [Is].EqualTo(0))
+            c.Update_BD_Local("Indices", "Concepto=Gas;", "", False, "codigo_indice=1", True, "MOD", "Concept||")
+            Assert.That(Valor(c, "select Concepto from Indices"), [Is].EqualTo("Gas"))
+            c.Update_BD_Local("Indices", "Concepto=Agua;", "", False, "codigo_indice=1", True, "HOY", "")
+            Assert.That(Valor(c, "select Fecha_Inc from INCIDENCIAS where Tipo_Incidencia='HOY'"), [Is].EqualTo(Date.Today))
+            f.con.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
+    <Test>
     Public Sub SqlServer_AbreSoloBasesExistentesYUsaSuSintaxis()
         File.Copy(Path.Combine(Application.StartupPath, "BaseDatos1.orig"), Path.Combine(Application.StartupPath, "TIENDA.db"), True)
         Assert.That(ConexionBD.AbrirConexionXTipoPrograma("NO_EXISTE.db"), [Is].Null)
         Dim c As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("TIENDA.db")
-        c.GrabacionBD("create table T (a char(10), b long not null)")
+        c.GrabacionBD("create table T (a char(10), b long not null, Tienda char(10))")
         c.Insert_BD_Local("T", "a=x;b=1;", "", False)
+        c.Insert_BD_Local("T", "a=w;b=3;", "T1", False)
+        c.Update_BD_Local("T", "a=v;", "T2", False, "b=3")
+        Assert.That(Valor(c, "select a from T where Tienda='T1'"), [Is].EqualTo("w"))
+        c.Update_BD_Local("T", "a=v;", "T1", False)
+        Assert.That(Valor(c, "select a from T where b=3"), [Is].EqualTo("v"))
         c.Update_BD_Local("T", "a=y;b=2;", "", True, "b=1", True, "MOD", "a|b|")
         Assert.That(Log()(0), [Is].EqualTo("UPDATE T SET a = 'y', b = 2 WHERE b=1"))
         Assert.That(Valor(c, "select Valor_Final_Texto from INCIDENCIAS"), [Is].EqualTo("2"))

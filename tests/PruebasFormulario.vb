@@ -23,6 +23,27 @@ Public Class PruebasFormulario
         GetType(frmPrincipal).GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, argumentos)
     End Sub
 
+    ''' <summary>Runs accion, accepting each message box it shows; returns how many were shown.</summary>
+    Friend Shared Function Aceptando(accion As Action) As Integer
+        Dim vistas As Integer = 0
+        Dim reloj As New Timer With {.Interval = 300}
+        AddHandler reloj.Tick, Sub()
+                                   For Each ventana As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If Not TypeOf ventana Is frmPrincipal Then
+                                           vistas += 1
+                                           ventana.Close()
+                                       End If
+                                   Next
+                               End Sub
+        reloj.Start()
+        Try
+            accion()
+        Finally
+            reloj.Dispose()
+        End Try
+        Return vistas
+    End Function
+
     Private Function Consultar(sql As String) As Object
         Dim c As New ConexionBD(f.con)
         Dim dt As DataTable = c.ConsultaBD_DataTable(sql)
@@ -35,7 +56,7 @@ Public Class PruebasFormulario
         Assert.That(Consultar("select count(*) from Indices"), [Is].EqualTo(0))
         Assert.That(Consultar("select ultimo from _contador_color"), [Is].EqualTo(1))
         Assert.That(Consultar("select CODIGO from _RESTRICCION_modificar"), [Is].EqualTo("ControlGastos-ControlGastos.frmPrincipal"))
-        Assert.That(CInt(Consultar("select count(*) from _restriccion_campos where campo_nombre='Concepto'")), [Is].GreaterThan(0))
+        Assert.That(Consultar("select count(*) from _restriccion_campos where campo_nombre='Importe'"), [Is].EqualTo(1))
         Assert.That(f.gridGastos.BackgroundColor, [Is].EqualTo(Color.FromArgb(245, 248, 252)))
         Assert.That(f.gridTotales.Rows(0).Cells("texto_Totales").Value, [Is].EqualTo("TOTAL"))
         f.Close()
@@ -55,7 +76,7 @@ Public Class PruebasFormulario
     <Test>
     Public Sub NuevoConcepto_ImporteDelMes_Reemplazo_Totales_Y_Borrado()
         Abrir()
-        f.dtpFecha.Value = New Date(2024, 3, 15)
+        f.dtpFecha.Value = New Date(2024, 3, 15, 10, 30, 0)
         f.cmdNuevoGasto.PerformClick()
         f.txtConcepto.Text = "Luz"
         f.btnGuardarDescrip.PerformClick()
@@ -76,6 +97,7 @@ Public Class PruebasFormulario
         Invocar("txtImporte_KeyPress", f.txtImporte, New KeyPressEventArgs(Convert.ToChar(Keys.Enter)))
         Assert.That(f.gridGastos.Rows(0).Cells("Fecha_3").Value, [Is].EqualTo(80.0))
         Assert.That(f.gridTotales.Rows(0).Cells("total_3").Value, [Is].EqualTo(80.0))
+        Assert.That(Consultar("select count(*) from importes"), [Is].EqualTo(1))
 
         f.dtpFecha.Value = New Date(2024, 5, 15)
         Assert.That(f.gridGastos.Rows(0).Cells("fecha_1").Value, [Is].EqualTo(80.0))
@@ -84,6 +106,14 @@ Public Class PruebasFormulario
         Assert.That(f.gridGastos.Rows.Count, [Is].EqualTo(0))
         Assert.That(Consultar("select count(*) from importes"), [Is].EqualTo(0))
         f.Close()
+    End Sub
+
+    <Test>
+    Public Sub Arranque_SinBaseDeDatos_AvisaYCierra()
+        Dim archivo As String = Path.Combine(Application.StartupPath, "BaseDatos1.mdb")
+        File.Delete(archivo)
+        Assert.That(Aceptando(Sub() Abrir()), [Is].EqualTo(1))
+        Assert.That(f.Visible, [Is].False)
     End Sub
 
     <Test>
