@@ -261,9 +261,6 @@ Public Class ConexionBD
             Next
             GrabacionBD = cmd.ExecuteNonQuery()
 
-        Catch exOLEDB As OleDb.OleDbException
-            GrabacionBD = -1
-            MsgBox("Error al ejecutar esta sentencia: " & consulta & vbCrLf & vbCrLf & "Descripción del error que da el programa: " & exOLEDB.Message, vbInformation, "ATENCION - Error de grabación")
         Catch ex As Exception
             GrabacionBD = -1
             MsgBox("Error al ejecutar esta sentencia: " & consulta & vbCrLf & vbCrLf & "Descripción del error que da el programa: " & ex.Message, vbInformation, "ATENCION - Error de grabación")
