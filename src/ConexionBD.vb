@@ -15,7 +15,7 @@ Public Class ConexionBD
     Public Sub New(Conexion As OleDbConnection)
         _conexion = Conexion
         separadorDecimal = System.Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator
-        If LCase(Conexion.ConnectionString).Contains(SUBSTITUCION_TOKEN_BASE) Or LCase(Conexion.ConnectionString).Contains(SUBSTITUCION_PORCENTAJE_BASE) Then
+        If LCase(Conexion.ConnectionString).Contains(PROVEEDOR_SQLNCLI) Or LCase(Conexion.ConnectionString).Contains(PROVEEDOR_SQLOLEDB) Then
             esBaseSQL = True
         End If
     End Sub
@@ -149,10 +149,10 @@ Public Class ConexionBD
         ConsultaBD = Nothing
 
         If esBaseSQL Then
-            consulta = consulta.Replace(SUBSTITUCION_MINUSC, CARACTER_ASTERISCO)
-            consulta = consulta.Replace(SUBSTITUCION_PREGUNTA, SUBSTITUCION_INT)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_FNOW, SUBSTITUCION_GETDATE, RegexOptions.IgnoreCase)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_DECIMAL, SUBSTITUCION_BIT, RegexOptions.IgnoreCase)
+            consulta = consulta.Replace(COMILLA_DOBLE, COMILLA_SIMPLE)
+            consulta = consulta.Replace(TIPO_LONG_JET, TIPO_INT_SQL)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, FUNCION_NOW_JET, FUNCION_GETDATE_SQL, RegexOptions.IgnoreCase)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, VERDADERO_JET, VERDADERO_SQL, RegexOptions.IgnoreCase)
         End If
 
         Dim cmd As New System.Data.OleDb.OleDbCommand
@@ -181,10 +181,10 @@ Public Class ConexionBD
         ConsultaBD_DataTableReader = Nothing
 
         If esBaseSQL Then
-            consulta = consulta.Replace(SUBSTITUCION_MINUSC, CARACTER_ASTERISCO)
-            consulta = consulta.Replace(SUBSTITUCION_PREGUNTA, SUBSTITUCION_INT)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_FNOW, SUBSTITUCION_GETDATE, RegexOptions.IgnoreCase)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_DECIMAL, SUBSTITUCION_BIT, RegexOptions.IgnoreCase)
+            consulta = consulta.Replace(COMILLA_DOBLE, COMILLA_SIMPLE)
+            consulta = consulta.Replace(TIPO_LONG_JET, TIPO_INT_SQL)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, FUNCION_NOW_JET, FUNCION_GETDATE_SQL, RegexOptions.IgnoreCase)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, VERDADERO_JET, VERDADERO_SQL, RegexOptions.IgnoreCase)
         End If
 
         Try
@@ -214,10 +214,10 @@ Public Class ConexionBD
         ConsultaBD_DataTable = Nothing
 
         If esBaseSQL Then
-            consulta = consulta.Replace(SUBSTITUCION_MINUSC, CARACTER_ASTERISCO)
-            consulta = consulta.Replace(SUBSTITUCION_PREGUNTA, SUBSTITUCION_INT)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_FNOW, SUBSTITUCION_GETDATE, RegexOptions.IgnoreCase)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_DECIMAL, SUBSTITUCION_BIT, RegexOptions.IgnoreCase)
+            consulta = consulta.Replace(COMILLA_DOBLE, COMILLA_SIMPLE)
+            consulta = consulta.Replace(TIPO_LONG_JET, TIPO_INT_SQL)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, FUNCION_NOW_JET, FUNCION_GETDATE_SQL, RegexOptions.IgnoreCase)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, VERDADERO_JET, VERDADERO_SQL, RegexOptions.IgnoreCase)
         End If
 
         Try
@@ -246,10 +246,10 @@ Public Class ConexionBD
         GrabacionBD = 0
 
         If esBaseSQL Then
-            consulta = consulta.Replace(SUBSTITUCION_MINUSC, CARACTER_ASTERISCO)
-            consulta = consulta.Replace(SUBSTITUCION_PREGUNTA, SUBSTITUCION_INT)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_FNOW, SUBSTITUCION_GETDATE, RegexOptions.IgnoreCase)
-            consulta = Text.RegularExpressions.Regex.Replace(consulta, SUBSTITUCION_DECIMAL, SUBSTITUCION_BIT, RegexOptions.IgnoreCase)
+            consulta = consulta.Replace(COMILLA_DOBLE, COMILLA_SIMPLE)
+            consulta = consulta.Replace(TIPO_LONG_JET, TIPO_INT_SQL)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, FUNCION_NOW_JET, FUNCION_GETDATE_SQL, RegexOptions.IgnoreCase)
+            consulta = Text.RegularExpressions.Regex.Replace(consulta, VERDADERO_JET, VERDADERO_SQL, RegexOptions.IgnoreCase)
         End If
 
 
@@ -287,7 +287,7 @@ Public Class ConexionBD
 
 
         For i = 0 To UBound(campos) - 1
-            If InStr(campos(i), FIN_DE_SENTENCIA_SEPARADOR) <> 0 Then
+            If InStr(campos(i), SIGNO_IGUAL) <> 0 Then
             Else
                 campos(i - 1) = campos(i - 1) + campos(i)
                 campos(i) = ""
@@ -300,15 +300,15 @@ Public Class ConexionBD
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
 
-                campos1(i) = Split(campos(i), FIN_DE_SENTENCIA_SEPARADOR)(0)
+                campos1(i) = Split(campos(i), SIGNO_IGUAL)(0)
 
-                camposv(i) = Replace(Split(campos(i), FIN_DE_SENTENCIA_SEPARADOR)(1), SEPARADOR_CAMPOS_VALORES, TOKEN_COMA, 1)
+                camposv(i) = Replace(Split(campos(i), SIGNO_IGUAL)(1), SEPARADOR_CAMPOS_VALORES, ESPACIO, 1)
 
                 If i < UBound(campos) - 1 Then
-                    cadenatotal = cadenatotal + campos1(i) + FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                    cadenatotal = cadenatotal + campos1(i) + COMA_Y_ESPACIO
                 Else
                     If tienda.Length > 0 Then
-                        cadenatotal = cadenatotal + campos1(i) + FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR + "Tienda" + PARENTESIS_CERRADO
+                        cadenatotal = cadenatotal + campos1(i) + COMA_Y_ESPACIO + "Tienda" + PARENTESIS_CERRADO
                     Else
                         cadenatotal = cadenatotal + campos1(i) + PARENTESIS_CERRADO
                     End If
@@ -323,11 +323,11 @@ Public Class ConexionBD
         If cadenaCampos.Length > 0 Then
             If tienda.Length > 0 Then
                 cadenaCampos = Mid(cadenaCampos, 1, Len(cadenaCampos) - 1)
-                cadenaCampos = cadenaCampos & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR & "'" & tienda & "'" & PARENTESIS_CERRADO
+                cadenaCampos = cadenaCampos & COMA_Y_ESPACIO & "'" & tienda & "'" & PARENTESIS_CERRADO
             End If
 
             Dim consulta As String
-            consulta = PALABRAS_CLAVE_INS & Tabla & TOKEN_COMA & cadenatotal & PALABRAS_CLAVE_VALUES & cadenaCampos
+            consulta = PALABRAS_CLAVE_INS & Tabla & ESPACIO & cadenatotal & PALABRAS_CLAVE_VALUES & cadenaCampos
             If GrabacionBD(consulta) < 0 Then Exit Sub
 
             ' Grabacion de la sentencia en BD migracion
@@ -356,7 +356,7 @@ Public Class ConexionBD
 
 
         For i = 0 To UBound(campos) - 1
-            If InStr(campos(i), FIN_DE_SENTENCIA_SEPARADOR) <> 0 Then
+            If InStr(campos(i), SIGNO_IGUAL) <> 0 Then
             Else
                 campos(i - 1) = campos(i - 1) + campos(i)
                 campos(i) = ""
@@ -369,12 +369,12 @@ Public Class ConexionBD
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
 
-                campos1(i) = Split(campos(i), FIN_DE_SENTENCIA_SEPARADOR)(0)
+                campos1(i) = Split(campos(i), SIGNO_IGUAL)(0)
 
-                camposv(i) = Replace(Split(campos(i), FIN_DE_SENTENCIA_SEPARADOR)(1), SEPARADOR_CAMPOS_VALORES, TOKEN_COMA, 1)
+                camposv(i) = Replace(Split(campos(i), SIGNO_IGUAL)(1), SEPARADOR_CAMPOS_VALORES, ESPACIO, 1)
 
                 If i < UBound(campos) - 1 Then
-                    cadenatotal = cadenatotal + campos1(i) + FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                    cadenatotal = cadenatotal + campos1(i) + COMA_Y_ESPACIO
                 Else
                     cadenatotal = cadenatotal + campos1(i) + "¡ó%&"
                 End If
@@ -414,8 +414,8 @@ Public Class ConexionBD
                 Dim tb = "[" & Tabla & "]"
 
                 v1 = PALABRAS_CLAVEACC_UPD & tb & PALABRAS_CLAVE_SET & cadenaCampos
-                If LCase(condicion).Contains(FIN_DE_SENTENCIA_INTERMEDIA) Then
-                    Dim separador() As String = {FIN_DE_SENTENCIA_INTERMEDIA}
+                If LCase(condicion).Contains(CONECTOR_AND) Then
+                    Dim separador() As String = {CONECTOR_AND}
                     Dim cadena() As String
                     Dim cadenaAConstruir As String = ""
 
@@ -426,7 +426,7 @@ Public Class ConexionBD
                         If i = cadena.Count - 1 Then
                             cadenaAConstruir = cadenaAConstruir & PALABRAS_CLAVE_AND & cadena(i).ToString
                         Else
-                            cadenaAConstruir = cadenaAConstruir & PALABRAS_CLAVE_AND & cadena(i).ToString & FIN_DE_SENTENCIA_INTERMEDIA
+                            cadenaAConstruir = cadenaAConstruir & PALABRAS_CLAVE_AND & cadena(i).ToString & CONECTOR_AND
                         End If
                     Next
                     v1 = v1 & PALABRAS_CLAVE_WHERE & cadenaAConstruir
@@ -478,26 +478,26 @@ Public Class ConexionBD
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
         ds.Reset()
-        adaptador.Fill(ds, TABLA_EMPLEADOS)
+        adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
 
                 If valores(i) IsNot Nothing Then
-                    If valores(i).Contains(CARACTER_ASTERISCO) Then
-                        valores(i) = valores(i).Replace(CARACTER_ASTERISCO, SUBSITUCION_ASTERISCO)
+                    If valores(i).Contains(COMILLA_SIMPLE) Then
+                        valores(i) = valores(i).Replace(COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
                     End If
                 End If
 
-                Dim tipoColumna As String = ds.Tables(TABLA_EMPLEADOS).Columns(campos(i)).DataType.ToString()
+                Dim tipoColumna As String = ds.Tables(TABLA_ESQUEMA).Columns(campos(i)).DataType.ToString()
                 Select Case tipoColumna
-                    Case COLUMNA_TIPO_STRING
-                        cadena = cadena & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                    Case COLUMNA_TIPO_BYTE
+                        cadena = cadena & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT16
-                        cadena = cadena & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT32
-                        cadena = cadena & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT64
-                        cadena = cadena & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DECIMAL
                         Dim valorDecimal As String = valores(i)
                         If separadorDecimal = COMA Then
@@ -507,17 +507,17 @@ Public Class ConexionBD
                             valorDecimal = valorDecimal.Replace(COMA, "")
                         End If
 
-                        cadena = cadena & valorDecimal & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & valorDecimal & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_BOOLEAN
-                        cadena = cadena & IIf(valores(i).Length = 0, 0, valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & IIf(valores(i).Length = 0, 0, valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DATETIME
-                        cadena = cadena & CARACTER_ASTERISCO & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & COMILLA_SIMPLE & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_TEXTO
-                        cadena = cadena & CARACTER_ASTERISCO & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & COMILLA_SIMPLE & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DOBLEBYTE
-                        cadena = cadena & CARACTER_ASTERISCO & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & COMILLA_SIMPLE & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case Else
-                        cadena = cadena & CARACTER_ASTERISCO & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & COMILLA_SIMPLE & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                 End Select
             End If
         Next
@@ -533,27 +533,27 @@ Public Class ConexionBD
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
         ds.Reset()
-        adaptador.Fill(ds, TABLA_EMPLEADOS)
+        adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
 
                 If valores(i) IsNot Nothing Then
-                    If valores(i).Contains(CARACTER_ASTERISCO) Then
-                        valores(i) = valores(i).Replace(CARACTER_ASTERISCO, SUBSITUCION_ASTERISCO)
+                    If valores(i).Contains(COMILLA_SIMPLE) Then
+                        valores(i) = valores(i).Replace(COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
                     End If
                 End If
 
-                Dim tipoColumna As String = ds.Tables(TABLA_EMPLEADOS).Columns(campos(i)).DataType.ToString()
+                Dim tipoColumna As String = ds.Tables(TABLA_ESQUEMA).Columns(campos(i)).DataType.ToString()
                 Select Case tipoColumna
 
-                    Case COLUMNA_TIPO_STRING
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                    Case COLUMNA_TIPO_BYTE
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT16
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT32
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT64
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valores(i) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DECIMAL
                         Dim valorDecimal As String = valores(i)
                         If separadorDecimal = COMA Then
@@ -562,17 +562,17 @@ Public Class ConexionBD
                         Else
                             valorDecimal = valorDecimal.Replace(COMA, "")
                         End If
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valorDecimal & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & valorDecimal & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_BOOLEAN
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & IIf(valores(i).Length = 0, 0, valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_ESPACIOS & IIf(valores(i).Length = 0, 0, valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DATETIME
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMAS & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMILLA & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_TEXTO
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMAS & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMILLA & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DOBLEBYTE
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMAS & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMILLA & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case Else
-                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMAS & valores(i) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & campos(i) & FIGURA_IGUAL_CON_COMILLA & valores(i) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                 End Select
             End If
         Next
@@ -588,27 +588,27 @@ Public Class ConexionBD
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
         ds.Reset()
-        adaptador.Fill(ds, TABLA_EMPLEADOS)
+        adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
 
                 If valores(i) IsNot Nothing Then
-                    If valores(i).Contains(CARACTER_ASTERISCO) Then
-                        valores(i) = valores(i).Replace(CARACTER_ASTERISCO, SUBSITUCION_ASTERISCO)
+                    If valores(i).Contains(COMILLA_SIMPLE) Then
+                        valores(i) = valores(i).Replace(COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
                     End If
                 End If
 
-                Dim tipoColumna As String = ds.Tables(TABLA_EMPLEADOS).Columns(Trim(campos(i))).DataType.ToString()
+                Dim tipoColumna As String = ds.Tables(TABLA_ESQUEMA).Columns(Trim(campos(i))).DataType.ToString()
                 Select Case tipoColumna
 
-                    Case COLUMNA_TIPO_STRING
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                    Case COLUMNA_TIPO_BYTE
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT16
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT32
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_INT64
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & Trim(valores(i)) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DECIMAL
                         Dim valorDecimal As String = Trim(valores(i))
                         If separadorDecimal = COMA Then
@@ -617,17 +617,17 @@ Public Class ConexionBD
                         Else
                             valorDecimal = valorDecimal.Replace(COMA, "")
                         End If
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & valorDecimal & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & valorDecimal & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_BOOLEAN
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & IIf(valores(i).Length = 0, 0, Trim(valores(i))) & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_ESPACIOS & IIf(valores(i).Length = 0, 0, Trim(valores(i))) & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DATETIME
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMAS & Trim(valores(i)) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMILLA & Trim(valores(i)) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_TEXTO
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMAS & Trim(valores(i)) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMILLA & Trim(valores(i)) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case COLUMNA_TIPO_DOBLEBYTE
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMAS & Trim(valores(i)) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMILLA & Trim(valores(i)) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                     Case Else
-                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMAS & Trim(valores(i)) & CARACTER_ASTERISCO & FIN_DE_SENTENCIA_DE_CAMPO_SEPARADOR
+                        cadena = cadena & prefijo & PUNTO & Trim(campos(i)) & FIGURA_IGUAL_CON_COMILLA & Trim(valores(i)) & COMILLA_SIMPLE & COMA_Y_ESPACIO
                 End Select
             End If
         Next
@@ -663,7 +663,7 @@ Public Class ConexionBD
                  "VALUES (" & "#" & Date.Now.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
                  ",'" & codigoIncidencia & "'" &
                  ",'" & Tabla & "'" &
-                 ",'" & Replace(condicion, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE) & "'" &
+                 ",'" & Replace(condicion, COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA) & "'" &
                  ",''" &
                  ",''" &
                  ",?" &
@@ -691,7 +691,7 @@ Public Class ConexionBD
                      "VALUES (" & "#" & Date.Now.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#" & ",#" & Date.Now.ToShortTimeString & "#" &
                      ",'" & codigoIncidencia & "'" &
                      ",'" & Tabla & "'" &
-                     ",'" & Replace(condicion, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE) & "'" &
+                     ",'" & Replace(condicion, COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA) & "'" &
                      ",'" & tipoincidencia & "','" & valorAnteriorTipo & "','" & valorNuevoTipo & "'" &
                      ",'" & textoincidencia & "','" & valorAnteriorTexto & "','" & valorNuevoTexto & "'" &
                      ",'" & detalleincidencia & "','" & valorAnteriorDetalle & "','" & valorNuevoDetalle & "',?" &
@@ -707,17 +707,17 @@ Public Class ConexionBD
     Private Function SeHanModificadoCampos(tabla As String, condicion As String, cadenaValores As String, campo1 As String, ByRef valorAnterior1 As String, ByRef valorNuevo1 As String, campo2 As String, ByRef valorAnterior2 As String, ByRef valorNuevo2 As String, campo3 As String, ByRef valorAnterior3 As String, ByRef valorNuevo3 As String) As Boolean
 
         Dim modificado As Boolean = False
-        Dim consulta As String = TOKEN_NUMERO_COPIA + campo1
+        Dim consulta As String = PALABRAS_CLAVE_SELECT + campo1
 
         If campo2 <> "" Then
-            consulta = consulta & SEPARADOR_TOKEN & campo2
+            consulta = consulta & COMA & campo2
         End If
 
         If campo3 <> "" Then
-            consulta = consulta & SEPARADOR_TOKEN & campo3
+            consulta = consulta & COMA & campo3
         End If
 
-        consulta = consulta & SEPARADOR_ENTRE_CAMPO_Y_VALOR_DE_TODOS_CAMPOS_MODIFICADOS & tabla & PALABRAS_CLAVE_WHERE & condicion
+        consulta = consulta & PALABRAS_CLAVE_FROM & tabla & PALABRAS_CLAVE_WHERE & condicion
 
         Dim lector As DataTableReader = ConsultaBD_DataTableReader(consulta)
         Dim valorToken As String
@@ -811,9 +811,9 @@ Public Class ConexionBD
 
         lector.Close()
 
-        valorAnterior1 = Replace(valorAnterior1, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE)
-        valorAnterior2 = Replace(valorAnterior2, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE)
-        valorAnterior3 = Replace(valorAnterior3, CARACTER_ASTERISCO, CARACTER_COMILLA_SIMPLE)
+        valorAnterior1 = Replace(valorAnterior1, COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
+        valorAnterior2 = Replace(valorAnterior2, COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
+        valorAnterior3 = Replace(valorAnterior3, COMILLA_SIMPLE, COMILLA_SIMPLE_DOBLADA)
 
         Return modificado
     End Function
@@ -835,10 +835,10 @@ Public Class ConexionBD
                 If Regex.Replace(Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))), "^\[.*\]\.", "") = UCase(campo) Then
                     valorencontrado = UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(1))
                     valorencontrado = Trim(valorencontrado)
-                    If Left(valorencontrado, 1) = CARACTER_ASTERISCO Then
+                    If Left(valorencontrado, 1) = COMILLA_SIMPLE Then
                         valorencontrado = Mid(valorencontrado, 2)
                     End If
-                    If Right(valorencontrado, 1) = CARACTER_ASTERISCO Then
+                    If Right(valorencontrado, 1) = COMILLA_SIMPLE Then
                         valorencontrado = Mid(valorencontrado, 1, Len(valorencontrado) - 1)
                     End If
                     encontrado = True
@@ -851,10 +851,10 @@ Public Class ConexionBD
             If Regex.Replace(Trim(UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(0))), "^\[.*\]\.", "") = UCase(campo) Then
                 valorencontrado = UCase(Split(campos(indice), FIGURA_IGUAL_CON_ESPACIOS)(1))
                 valorencontrado = Trim(valorencontrado)
-                If Left(valorencontrado, 1) = CARACTER_ASTERISCO Then
+                If Left(valorencontrado, 1) = COMILLA_SIMPLE Then
                     valorencontrado = Mid(valorencontrado, 2)
                 End If
-                If Right(valorencontrado, 1) = CARACTER_ASTERISCO Then
+                If Right(valorencontrado, 1) = COMILLA_SIMPLE Then
                     valorencontrado = Mid(valorencontrado, 1, Len(valorencontrado) - 1)
                 End If
             End If
@@ -875,7 +875,7 @@ Public Class ConexionBD
         Dim numArchivo As Integer
         Dim archivo As String
         numArchivo = FreeFile()
-        If tienda = TRABAJAR_CON_TIENDA Then
+        If tienda = SIN_TIENDA Then
             archivo = ruta & ARCHIVO_COMANDOS_MIGRACION_1
 
         Else
@@ -892,7 +892,7 @@ Public Class ConexionBD
 
         nombre = Split(System.IO.Path.GetFileName(_conexion.DataSource), PUNTO)(0)
 
-        If LCase(_conexion.ConnectionString).Contains(SUBSTITUCION_TOKEN_BASE) Or LCase(_conexion.ConnectionString).Contains(SUBSTITUCION_PORCENTAJE_BASE) Then
+        If LCase(_conexion.ConnectionString).Contains(PROVEEDOR_SQLNCLI) Or LCase(_conexion.ConnectionString).Contains(PROVEEDOR_SQLOLEDB) Then
             nombre = _conexion.Database
         End If
 
