@@ -33,7 +33,6 @@ Public Class ConexionBD
         ' Mostrar un mensaje para seleccionar la base de datos
         nombre = InputBox("Base de datos a abrir", "Abrir bases", "")
         Dim cadenaConexion As String = ""
-        Dim empresa As Long = -1
 
         Select Case Trim(nombre)
             Case "CONSOLIDADO"
@@ -110,9 +109,6 @@ Public Class ConexionBD
     ''' </summary>
     ''' <returns>Un ConexionBD abierto y asignado o Nothing en el caso de que se produzca algún error.</returns>
     Public Shared Function AbrirConexionXTipoPrograma(tipoPrograma As String) As ConexionBD
-
-        Dim BaseConexion As String = ""
-        Dim rc As Long = -1
 
         If tipoPrograma.Length > 0 Then
 
@@ -343,7 +339,7 @@ Public Class ConexionBD
     Public Sub Update_BD_Local(Tabla As String, Campos_Valores As String, tienda As String, Migracion As Boolean, Optional condicion As String = "", Optional GeneraIncidencia As Boolean = False, Optional CodIncidencia As String = "", Optional DetalleModificacion As String = "", Optional textolibreincidencia As String = "", Optional codEmpleado_autor As Long = -1)
 
         Dim cadenaCampos As String
-        Dim v1 As String
+        Dim consulta As String
         Dim i As Integer
         Dim cadenatotal As String
         Dim camposv() As String
@@ -392,9 +388,9 @@ Public Class ConexionBD
 
 
             If (condicion = "") Then
-                v1 = PALABRAS_CLAVE_UPD & Tabla & PALABRAS_CLAVE_SET & cadenaCampos
+                consulta = PALABRAS_CLAVE_UPD & Tabla & PALABRAS_CLAVE_SET & cadenaCampos
             Else
-                v1 = PALABRAS_CLAVE_UPD & Tabla & PALABRAS_CLAVE_SET & cadenaCampos & PALABRAS_CLAVE_WHERE & condicion
+                consulta = PALABRAS_CLAVE_UPD & Tabla & PALABRAS_CLAVE_SET & cadenaCampos & PALABRAS_CLAVE_WHERE & condicion
 
             End If
 
@@ -408,12 +404,12 @@ Public Class ConexionBD
             If (condicion = "") Then
 
                 Dim tb = "[" & Tabla & "]"
-                v1 = PALABRAS_CLAVEACC_UPD & tb & PALABRAS_CLAVE_SET & cadenaCampos
+                consulta = PALABRAS_CLAVEACC_UPD & tb & PALABRAS_CLAVE_SET & cadenaCampos
 
             Else
                 Dim tb = "[" & Tabla & "]"
 
-                v1 = PALABRAS_CLAVEACC_UPD & tb & PALABRAS_CLAVE_SET & cadenaCampos
+                consulta = PALABRAS_CLAVEACC_UPD & tb & PALABRAS_CLAVE_SET & cadenaCampos
                 If LCase(condicion).Contains(CONECTOR_AND) Then
                     Dim separador() As String = {CONECTOR_AND}
                     Dim cadena() As String
@@ -429,10 +425,10 @@ Public Class ConexionBD
                             cadenaAConstruir = cadenaAConstruir & PALABRAS_CLAVE_AND & cadena(i).ToString & CONECTOR_AND
                         End If
                     Next
-                    v1 = v1 & PALABRAS_CLAVE_WHERE & cadenaAConstruir
+                    consulta = consulta & PALABRAS_CLAVE_WHERE & cadenaAConstruir
 
                 Else
-                    v1 = v1 & PALABRAS_CLAVE_WHERE & condicion
+                    consulta = consulta & PALABRAS_CLAVE_WHERE & condicion
                 End If
 
             End If
@@ -443,30 +439,30 @@ Public Class ConexionBD
             GenerarIncidencia(Tabla, condicion, cadenaCampos, DetalleModificacion, CodIncidencia, codEmpleado_autor, textolibreincidencia)
         End If
 
-        If GrabacionBD(v1) < 0 Then Exit Sub
+        If GrabacionBD(consulta) < 0 Then Exit Sub
 
         ' Grabacion de la sentencia en BD migracion
         If Migracion Then
-            GrabaSentenciasMigracion(v1, tienda)
+            GrabaSentenciasMigracion(consulta, tienda)
         End If
 
     End Sub
 
     Public Sub Delete_BD_Local(Tabla As String, tienda As String, Migracion As Boolean, Optional condicion As String = "")
 
-        Dim v1 As String
+        Dim consulta As String
 
         If (condicion = "") Then
-            v1 = PALABRAS_CLAVE_DEL & Tabla
+            consulta = PALABRAS_CLAVE_DEL & Tabla
         Else
-            v1 = PALABRAS_CLAVE_DEL & Tabla & PALABRAS_CLAVE_WHERE & condicion
+            consulta = PALABRAS_CLAVE_DEL & Tabla & PALABRAS_CLAVE_WHERE & condicion
         End If
 
-        If GrabacionBD(v1) < 0 Then Exit Sub
+        If GrabacionBD(consulta) < 0 Then Exit Sub
 
         ' Grabacion de la sentencia en BD migracion
         If Migracion Then
-            GrabaSentenciasMigracion(v1, tienda)
+            GrabaSentenciasMigracion(consulta, tienda)
         End If
 
     End Sub
@@ -477,7 +473,6 @@ Public Class ConexionBD
         Dim ds As New DataSet
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
-        ds.Reset()
         adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
@@ -532,7 +527,6 @@ Public Class ConexionBD
         Dim ds As New DataSet
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
-        ds.Reset()
         adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
@@ -587,7 +581,6 @@ Public Class ConexionBD
         Dim ds As New DataSet
         Dim adaptador As New OleDbDataAdapter(PALABRAS_CLAVE_SEL & tabla, _conexion)
 
-        ds.Reset()
         adaptador.Fill(ds, TABLA_ESQUEMA)
         For i = 0 To UBound(campos) - 1
             If campos(i) <> "" Then
@@ -636,7 +629,7 @@ Public Class ConexionBD
     End Function
 
     Public Sub GenerarIncidencia(Tabla As String, condicion As String, cadenaValores As String, DetalleModificacion As String, codigoIncidencia As String, codEmpleado_Autor As Long, Optional textolibreincidencia As String = "")
-        Dim v1 As String = ""
+        Dim consulta As String = ""
         Dim valorAnteriorTipo As String = ""
         Dim valorNuevoTipo As String = ""
         Dim valorAnteriorTexto As String = ""
@@ -647,12 +640,9 @@ Public Class ConexionBD
         Dim textoincidencia As String = ""
         Dim detalleincidencia As String = ""
 
-
-        v1 = ""
-
         If DetalleModificacion = "" Then
 
-            v1 = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
+            consulta = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
                  "Tipo_Incidencia," &
                  "Fichero_incidencia," &
                  "Campo_Incidencia," &
@@ -668,7 +658,7 @@ Public Class ConexionBD
                  ",''" &
                  ",?" &
                  "," & codEmpleado_Autor & ")"
-            GrabacionBD(v1, textolibreincidencia)
+            GrabacionBD(consulta, textolibreincidencia)
 
         Else
 
@@ -679,7 +669,7 @@ Public Class ConexionBD
 
             If SeHanModificadoCampos(Tabla, condicion, cadenaValores, tipoincidencia, valorAnteriorTipo, valorNuevoTipo, textoincidencia, valorAnteriorTexto, valorNuevoTexto, detalleincidencia, valorAnteriorDetalle, valorNuevoDetalle) Then
 
-                v1 = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
+                consulta = "INSERT INTO INCIDENCIAS (Fecha_Inc,Hora_Inc," &
                      "Tipo_Incidencia," &
                      "Fichero_incidencia," &
                      "Campo_Incidencia," &
@@ -697,7 +687,7 @@ Public Class ConexionBD
                      ",'" & detalleincidencia & "','" & valorAnteriorDetalle & "','" & valorNuevoDetalle & "',?" &
                      "," & codEmpleado_Autor & ")"
 
-                GrabacionBD(v1, textolibreincidencia)
+                GrabacionBD(consulta, textolibreincidencia)
 
             End If
         End If
@@ -793,7 +783,7 @@ Public Class ConexionBD
                 End If
 
                 If Err.Number <> 0 Then
-                    If Trim(UCase(CStr(Trim(lector(2))))) = Trim(ConsultaValorTokenParaCampoYLinea(cadenaValores, campo3)) Then
+                    If Trim(UCase(CStr(Trim(lector(2))))) = Trim(valorToken) Then
 
                     Else
                         valorAnterior3 = CStr(Trim(lector(2)))
@@ -872,9 +862,7 @@ Public Class ConexionBD
 
         Dim ruta As String = ObtenerRutaEnsamblado()
 
-        Dim numArchivo As Integer
         Dim archivo As String
-        numArchivo = FreeFile()
         If tienda = SIN_TIENDA Then
             archivo = ruta & ARCHIVO_COMANDOS_MIGRACION_1
 
