@@ -488,10 +488,10 @@ Public Class Colorear
             ' The counter table's name is prefixed with bdd and idprocedimiento, so the table read
             ' depends on the database and procedure given to the constructor.
             sSql = "select ultimo from " & bdd & idprocedimiento & "_contador_color"
-            Dim daEmpl2 As New OleDbDataAdapter(sSql, conexionEmpleada)
-            Dim Dt As New DataTable()
-            daEmpl2.Fill(Dt)
-            dtReader = Dt.CreateDataReader
+            Dim adaptador As New OleDbDataAdapter(sSql, conexionEmpleada)
+            Dim tabla As New DataTable()
+            adaptador.Fill(tabla)
+            dtReader = tabla.CreateDataReader
             ' Only the first row's ultimo is used; a DBNull or non-numeric value fails the
             ' implicit conversion, the empty Catch swallows it and the earlier value stands.
             If dtReader.Read Then
@@ -513,10 +513,10 @@ Public Class Colorear
             Dim sSql As String = "select * from _colores where color=" & indicecol_a_usar
 
 
-            Dim daEmpl2 As New OleDbDataAdapter(sSql, conexionEmpleada)
-            Dim dtEmpl2 As New DataTable()
-            daEmpl2.Fill(dtEmpl2)
-            dtReader = dtEmpl2.CreateDataReader
+            Dim adaptador As New OleDbDataAdapter(sSql, conexionEmpleada)
+            Dim tabla As New DataTable()
+            adaptador.Fill(tabla)
+            dtReader = tabla.CreateDataReader
             ' When no row matches, every colour field keeps its value from the previous call, or
             ' Nothing on the first, and the getters and painting code work with that.
             If dtReader.Read() = True Then
@@ -560,7 +560,7 @@ Public Class Colorear
     Public Function ObtenerRestriccionModificar(ByVal formulario As String) As Boolean
         ' Changes are allowed by default; one matching restriction row is enough to deny them.
         Dim permitirmodificar As Boolean = True
-        Dim llama1 As String = llamador
+        Dim prefijoTabla As String = llamador
         ' Any caller whose name contains ventana_resumen, in any letter case, is checked against
         ' the shared name ventana_resumen instead of the form passed in.
         If (LCase(llamador).Contains(LCase("ventana_resumen"))) Then
@@ -569,11 +569,11 @@ Public Class Colorear
         If llamador.Contains("-") Then
             ' Only the part before the first hyphen names the restriction table, so a caller
             ' gastos-2 reads gastos_restriccion_modificar.
-            llama1 = llamador.Split("-")(0)
+            prefijoTabla = llamador.Split("-")(0)
         End If
         ' The pattern finds the form name anywhere between hyphens, so a codigo of -a-FrmX-b-
         ' matches FrmX; single quotes in the form name are doubled so the literal stays intact.
-        Dim sSql As String = "select codigo from " & llama1 & "_restriccion_modificar where codigo like '%-" & Replace(formulario, "'", "''") & "-%' and bdd='" & bdd & idprocedimiento & "'"
+        Dim sSql As String = "select codigo from " & prefijoTabla & "_restriccion_modificar where codigo like '%-" & Replace(formulario, "'", "''") & "-%' and bdd='" & bdd & idprocedimiento & "'"
         Dim conBdd As New ConexionBD(conexionEmpleada)
         Dim drTabla As DataTableReader = conBdd.ConsultaBD_DataTableReader(sSql)
         If drTabla.Read Then
@@ -588,14 +588,14 @@ Public Class Colorear
     ''' <returns>Lista de controles a inhibir</returns>
     Private Function ObtenerListaCamposRestringidos(ByVal formulario As String) As List(Of String)
         Dim lista_campos As List(Of String) = New List(Of String)
-        Dim llama1 As String = llamador
+        Dim prefijoTabla As String = llamador
         If llamador.Contains("-") Then
-            llama1 = llamador.Split("-")(0)
+            prefijoTabla = llamador.Split("-")(0)
         End If
         ' Unlike the check in ObtenerRestriccionModificar, the pattern has no leading wildcard, so
         ' only codigo values that begin with the form name between hyphens are returned, for
         ' example -FrmX-btnBorrar for FrmX.
-        Dim sSql As String = "select codigo from " & llama1 & "_restriccion_modificar where codigo like '-" & Replace(formulario, "'", "''") & "-%' and bdd='" & bdd & idprocedimiento & "'"
+        Dim sSql As String = "select codigo from " & prefijoTabla & "_restriccion_modificar where codigo like '-" & Replace(formulario, "'", "''") & "-%' and bdd='" & bdd & idprocedimiento & "'"
         Dim conBdd As New ConexionBD(conexionEmpleada)
         Dim drTabla As DataTableReader = conBdd.ConsultaBD_DataTableReader(sSql)
         While drTabla.Read
@@ -772,16 +772,16 @@ Public Class Colorear
                     ' Only a picture box named pictlogo is reloaded; its image is cleared first,
                     ' so it stays empty when internetlogos has no row or the file is absent.
                     If ctrl.Name = "pictlogo" Then
-                        Dim picturito As PictureBox = ctrl
+                        Dim imagenLogo As PictureBox = ctrl
 
                         Dim cBase As ConexionBD = New ConexionBD(conexionEmpleada)
-                        picturito.Image = Nothing
+                        imagenLogo.Image = Nothing
                         Dim dtreaderlogo As DataTableReader = cBase.ConsultaBD_DataTableReader("select * from internetlogos")
                         If dtreaderlogo.Read Then
                             ' The first row's codigo is taken as a file name inside the LOGOS
                             ' folder under the application's startup path.
                             If File.Exists(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo")) Then
-                                picturito.Load(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo"))
+                                imagenLogo.Load(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo"))
 
                             End If
 
@@ -939,14 +939,14 @@ Public Class Colorear
                     ' The logo is reloaded from the same query and folder as at the top level, and
                     ' it is cleared first in the same way.
                     If ctrl.Name = "pictlogo" Then
-                        Dim picturito As PictureBox = ctrl
+                        Dim imagenLogo As PictureBox = ctrl
 
                         Dim cBase As ConexionBD = New ConexionBD(conexionEmpleada)
-                        picturito.Image = Nothing
+                        imagenLogo.Image = Nothing
                         Dim dtreaderlogo As DataTableReader = cBase.ConsultaBD_DataTableReader("select * from internetlogos")
                         If dtreaderlogo.Read Then
                             If File.Exists(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo")) Then
-                                picturito.Load(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo"))
+                                imagenLogo.Load(Application.StartupPath & "\LOGOS\" & dtreaderlogo.Item("codigo"))
                             End If
                         End If
                     End If
@@ -974,10 +974,10 @@ Public Class Colorear
             ' The maximum is the first row's ultimo in _contador_color; it stays 1 if the table
             ' has no row.
             sSql = "select ultimo from _contador_color"
-            Dim daEmpl2 As New OleDbDataAdapter(sSql, conexionEmpleada)
-            Dim Dt As New DataTable()
-            daEmpl2.Fill(Dt)
-            dtReader = Dt.CreateDataReader
+            Dim adaptador As New OleDbDataAdapter(sSql, conexionEmpleada)
+            Dim tabla As New DataTable()
+            adaptador.Fill(tabla)
+            dtReader = tabla.CreateDataReader
             If dtReader.Read Then
                 indicecol_maximo = dtReader.GetValue(0)
             End If
@@ -1017,10 +1017,7 @@ Public Class Colorear
             Exit Sub
         End If
         If TypeOf cControl Is System.Windows.Forms.DataGridView Then
-            ' The new grid is replaced at once by cControl itself, so only the headers of
-            ' cControl's columns are read.
-            Dim dGrid As System.Windows.Forms.DataGridView = New DataGridView
-            dGrid = cControl
+            Dim dGrid As System.Windows.Forms.DataGridView = cControl
             For Each Columna As System.Windows.Forms.DataGridViewColumn In dGrid.Columns
                 If Columna.HeaderText.Length > 0 Then
                     BuscarCampoA_Grabar(Columna.HeaderText)
