@@ -39,9 +39,6 @@ Public Class frmPrincipal
     ''' </summary>
     Dim accion As String = ""
     Dim objColor As Colorear
-    Dim fecha_gastosMes As Double
-    Dim fecha_otrosMes As Double
-    Dim carpeta As String
     ''' <summary>
     ''' Passed to the Redimensionar and Colorear constructors together with procesador, as they
     ''' stand when the constructor runs.
@@ -832,7 +829,6 @@ Public Class frmPrincipal
     Private Sub cmdGuardar_Click(sender As Object, e As EventArgs) Handles cmdGuardar.Click
         Dim texto As String
         If txtImporte.Text.Length > 0 Then
-            texto = ""
             ' The month goes into two Jet #...# literals formatted as M/1/yyyy; the backslashes keep
             ' the slashes literal so the culture's date separator is not substituted. Example: 5
             ' March 2024 gives Fecha >= #3/1/2024# and Fecha < #4/1/2024#.
@@ -1054,43 +1050,40 @@ Public Class frmPrincipal
     ''' </summary>
     Public Sub crearTablas()
         Dim q As String = ""
-        On Error GoTo 0
         On Error Resume Next
         ' The restriction array filters on TABLE_TYPE = "TABLE", leaving out system tables and
         ' views.
         Dim dt As DataTable = con.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
-        Dim bol As Boolean = False
+        Dim existe As Boolean = False
         Dim i As Integer = 0
         ' Linear search that stops after the first row whose TABLE_NAME equals the wanted name.
-        While i < dt.Rows.Count And bol = False
+        While i < dt.Rows.Count And existe = False
             If dt.Rows(i).Item("TABLE_NAME").ToString = "Indices" Then
-                bol = True
+                existe = True
             End If
             i += 1
         End While
-        If bol = False Then
+        If existe = False Then
             ' Indices holds one row per category: a Long code and a 50-character concept, both
             ' required. This CREATE declares no key; new codes come from Obtenerindice.
             q = "Create table Indices (codigo_indice long not null,Concepto char(50) not null)"
             objConexionBD.GrabacionBD(q)
         End If
 
-        bol = False
+        existe = False
         i = 0
-        While i < dt.Rows.Count And bol = False
+        While i < dt.Rows.Count And existe = False
             If dt.Rows(i).Item("TABLE_NAME").ToString = "importes" Then
-                bol = True
+                existe = True
             End If
             i += 1
         End While
-        If bol = False Then
+        If existe = False Then
             ' importes refers to Indices only through codigo_indice; the table allows several rows
             ' for the same code and month, and CargarGrid then shows the last one read.
             q = "Create table importes (codigo_indice long not null,Fecha date,Importe Double)"
             objConexionBD.GrabacionBD(q)
         End If
-        On Error GoTo 0
-        On Error Resume Next
     End Sub
 
     ''' <summary>
